@@ -75,8 +75,8 @@ Public Class MobilEtiketMain
 
         ' Starts hidden in the tray. MENU is enabled only while hidden; GOSTER disables it again
         ' when the window is shown.
-        Me.WindowState = FormWindowState.Minimized
         Me.ShowInTaskbar = False
+        Me.WindowState = FormWindowState.Minimized
         MENU.Enabled = True
         Application.DoEvents()
 
@@ -319,8 +319,8 @@ Public Class MobilEtiketMain
 
     Private Sub SimpleButton1_Click(sender As Object, e As EventArgs) Handles SimpleButton1.Click
         If durum = True Then
-            Me.WindowState = FormWindowState.Minimized
             Me.ShowInTaskbar = False
+            Me.WindowState = FormWindowState.Minimized
             MENU.Enabled = True
         Else
             LISTDURUM.Items.Clear()
