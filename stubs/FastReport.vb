@@ -1,8 +1,9 @@
 ' Stand-in for FastReport (Report, its Dictionary and print settings, Config, and the data
 ' classes YazdirClass uses), which no registry here serves. LoadFromString reads the Dictionary of a
 ' stored .frx layout. Print stands in for the renderer and the printer: it runs each table data
-' source's SelectCommand through its connection, with @NAME bound to the report parameter NAME,
-' and appends the rows, one line each, to spool\<printer>.txt beside the program.
+' source's SelectCommand through its connection, with @NAME bound to the report parameter NAME (the
+' last one added, where the layout has one of that name too), and appends the rows, one line each,
+' to spool\<printer>.txt beside the program.
 Imports System.IO
 Imports System.Xml.Linq
 Imports FastReport.Data
@@ -99,7 +100,7 @@ Namespace FastReport.Data
                 con.ConnectionString = ConnectionString
                 cmd.CommandText = sql
                 cmd.CommandTimeout = CommandTimeout
-                For Each p As Parameter In parametreler
+                For Each p As Parameter In parametreler.GroupBy(Function(x) x.Name).Select(Function(g) g.Last())
                     Dim dp As Common.DbParameter = cmd.CreateParameter()
                     dp.ParameterName = "@" & p.Name
                     dp.Value = p.Expression

@@ -5,7 +5,7 @@
 Public Class YazdirTests
     Private Shared Function Dizayn(id As Integer, form As String, sorgu As String) As String
         Return "INSERT INTO RAPOR_BELGE (ID, FORM, DIZAYN_AD, DOSYA) VALUES (" & id & ", '" & form & "', 'D" & id & "', " &
-            "'<Report><Dictionary><MsSqlDataConnection Name=""C""><TableDataSource Name=""Q"" SelectCommand=""" & sorgu & """/></MsSqlDataConnection></Dictionary></Report>')"
+            "'<Report><Dictionary><MsSqlDataConnection Name=""C""><TableDataSource Name=""Q"" SelectCommand=""" & sorgu & """/></MsSqlDataConnection><Parameter Name=""FISID""/></Dictionary></Report>')"
     End Function
 
     <Fact>
