@@ -27,6 +27,7 @@ if [ -z "$(sql -N -e "SHOW DATABASES LIKE 'mobiletiket'")" ]; then
 fi
 
 pgrep -x cupsd >/dev/null || cupsd
+for i in $(seq 30); do lpstat -r >/dev/null 2>&1 && break; sleep 1; done
 for p in Etiket_Yazicisi Fis_Yazicisi; do
   lpstat -p "$p" >/dev/null 2>&1 || lpadmin -p "$p" -E -v socket://127.0.0.1:9
 done
