@@ -114,7 +114,6 @@ Namespace DevExpress.XtraEditors
 
         Public Sub New()
             Controls.Add(Liste)
-            AddHandler Liste.DropDown, Sub() Doldur()
             AddHandler Liste.SelectionChangeCommitted, Sub() EditValue = Properties.Satirlar(Liste.SelectedIndex)(Properties.ValueMember)
         End Sub
 
