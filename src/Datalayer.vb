@@ -57,8 +57,16 @@ Public Class Datalayer
         End Using
     End Function
 
-    Public Sub SaveRow(sql As String)
-        Using con As DbConnection = Ac(), cmd As DbCommand = con.CreateCommand()
+    ''' <summary>
+    ''' A transaction on a connection of its own, for SaveRow and Save to share. Save ends it.
+    ''' </summary>
+    Public Function BeginTransaction() As DbTransaction
+        Return Ac().BeginTransaction()
+    End Function
+
+    Public Sub SaveRow(sql As String, Optional islem As DbTransaction = Nothing)
+        Using con As DbConnection = If(islem Is Nothing, Ac(), Nothing), cmd As DbCommand = If(con, islem.Connection).CreateCommand()
+            cmd.Transaction = islem
             cmd.CommandText = sql
             cmd.ExecuteNonQuery()
         End Using
@@ -67,8 +75,8 @@ Public Class Datalayer
     ''' <summary>
     ''' Inserts each Hashtable as a row of the table its TABLO names (tablo when it names none).
     ''' Only keys that are columns of that table are written, as parameters; ID "0" is left to the
-    ''' database. All rows go in one transaction: islem when given, else one of its own that is
-    ''' committed here. On an error it is rolled back and "E" is returned.
+    ''' database. All rows go in one transaction, islem when given, else one of its own; it is
+    ''' committed here and its connection closed. On an error it is rolled back and "E" is returned.
     ''' </summary>
     Public Function Save(satirlar As ArrayList, tablo As String, islem As DbTransaction) As String
         Dim con As DbConnection = If(islem Is Nothing, Ac(), islem.Connection)
@@ -92,14 +100,14 @@ Public Class Datalayer
                     cmd.ExecuteNonQuery()
                 End Using
             Next
-            If islem Is Nothing Then trn.Commit()
+            trn.Commit()
             Return "S"
         Catch ex As Exception
             trn.Rollback()
             SonHata = ex.Message
             Return "E"
         Finally
-            If islem Is Nothing Then con.Dispose()
+            con.Dispose()
         End Try
     End Function
 End Class

@@ -50,13 +50,16 @@ Public Class MobilEtiketMain
         durum = True
     End Sub
 
+    Private Uygulama As Mutex
+
     Private Sub GenelAyalar()
 
-        Using Uygulama As New Mutex(False, "SINGLE_INSTANCE_APP_MUTEX")
-            If Not Uygulama.WaitOne(0, False) Then
-                Uygulama.Close()
-            End If
-        End Using
+        ' Held as long as the program runs, so a second copy finds it taken and ends.
+        Uygulama = New Mutex(False, "SINGLE_INSTANCE_APP_MUTEX")
+        If Not Uygulama.WaitOne(0, False) Then
+            Uygulama.Close()
+            End
+        End If
 
         ' Starts from tr-TR but sets "." as the decimal separator and "," as the group separator
         ' for numbers and currency. Module1.DecimalSeparator therefore receives ".".
@@ -72,6 +75,7 @@ Public Class MobilEtiketMain
         ' Windows starts the program at logon and follows the exe if it moves.
         File = Registry.CurrentUser.CreateSubKey("SOFTWARE\MICROSOFT\WINDOWS\CURRENTVERSION\RUN")
         File.SetValue(Application.ProductName.ToString, Application.ExecutablePath.ToString)
+        File.Close()
 
         ' Starts hidden in the tray. MENU is enabled only while hidden; GOSTER disables it again
         ' when the window is shown.
@@ -171,6 +175,7 @@ Public Class MobilEtiketMain
         Ini.YazSayi("AYARLAR", "LOKASYONBAZLI", 1)
 
         Dim TableParameter As New ArrayList
+        Dim islem As Common.DbTransaction = Nothing
 
         If chkLokasyonBazli.Checked = True Then
 
@@ -185,7 +190,8 @@ Public Class MobilEtiketMain
             Ini.YazSayi("AYARLAR", "LOKASYONBAZLI", 1)
             Ini.YazSayi("AYARLAR", "LOKASYON", secilenLokasyon)
 
-            Datalayer.GetInstance.SaveRow("DELETE FROM MOBIL_YAZDIR WHERE LOKASYON=" & secilenLokasyon)
+            islem = Datalayer.GetInstance.BeginTransaction()
+            Datalayer.GetInstance.SaveRow("DELETE FROM MOBIL_YAZDIR WHERE LOKASYON=" & secilenLokasyon, islem)
 
             For i As Integer = 0 To YAZICILOKASYONGRD.RowCount - 1
                 Dim Id As String = YAZICILOKASYONGRD.GetDataRow(i).Item("ID")
@@ -211,7 +217,8 @@ Public Class MobilEtiketMain
             Ini.YazSayi("AYARLAR", "LOKASYONBAZLI", 0)
             Ini.YazSayi("AYARLAR", "LOKASYON", 0)
 
-            Datalayer.GetInstance.SaveRow("DELETE FROM MOBIL_YAZDIR")
+            islem = Datalayer.GetInstance.BeginTransaction()
+            Datalayer.GetInstance.SaveRow("DELETE FROM MOBIL_YAZDIR", islem)
 
             For i As Integer = 0 To YAZICILOKASYONGRD.RowCount - 1
                 Dim Id As String = YAZICILOKASYONGRD.GetDataRow(i).Item("ID")
@@ -230,13 +237,14 @@ Public Class MobilEtiketMain
         If TableParameter.Count > 0 Then
             ' A result of "E" from Save is treated as failure: the message comes from
             ' getErrorMessage and is also logged to LISTDURUM. Any other result counts as success.
-            If Not Datalayer.GetInstance.Save(TableParameter, "MOBIL_YAZDIR", Nothing).Equals("E") Then
+            If Not Datalayer.GetInstance.Save(TableParameter, "MOBIL_YAZDIR", islem).Equals("E") Then
                 MsgBox("İşlem başarıyla tamamlandı.")
             Else
                 LastError = Datalayer.GetInstance.getErrorMessage
                 MsgBox(LastError)
             End If
         Else
+            islem.Connection.Dispose()
             MsgBox("İşlem başarısız")
         End If
 

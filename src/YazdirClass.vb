@@ -210,8 +210,12 @@ Public Class YazdirClass
                                 Siparisrapor.Dictionary.Connections.Add(ERP12ConStr)
                             End If
 
-                            ' Unlike the label job, layout parameters are kept, and PCID carries
-                            ' the order ID, not the location ID.
+                            ' Unlike the label job, the layout's other parameters are kept; its own
+                            ' PCID and FISID give way to these. PCID carries the order ID, not the
+                            ' location ID.
+                            For Each ad As String In {"PCID", "FISID"}
+                                If Siparisrapor.Dictionary.Parameters.FindByName(ad) IsNot Nothing Then Siparisrapor.Dictionary.Parameters.Remove(Siparisrapor.Dictionary.Parameters.FindByName(ad))
+                            Next
                             Dim PcIdParam As FastReport.Data.Parameter = New FastReport.Data.Parameter With {
                                                         .Name = "PCID",
                                                         .Expression = SIPARISLER.Rows(i)("ID")
@@ -293,7 +297,10 @@ Public Class YazdirClass
                                 Siparisrapor.Dictionary.Connections.Add(ERP12ConStr)
                             End If
 
-                            ' PCID and FISID both carry the receipt ID.
+                            ' PCID and FISID both carry the receipt ID, in place of the layout's own.
+                            For Each ad As String In {"PCID", "FISID"}
+                                If Siparisrapor.Dictionary.Parameters.FindByName(ad) IsNot Nothing Then Siparisrapor.Dictionary.Parameters.Remove(Siparisrapor.Dictionary.Parameters.FindByName(ad))
+                            Next
                             Dim PcIdParam As FastReport.Data.Parameter = New FastReport.Data.Parameter With {
                                                         .Name = "PCID",
                                                         .Expression = SIPARISLER.Rows(i)("ID")

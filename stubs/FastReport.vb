@@ -2,8 +2,8 @@
 ' classes YazdirClass uses), which no registry here serves. LoadFromString reads the Dictionary of a
 ' stored .frx layout. Print stands in for the renderer and the printer: it runs each table data
 ' source's SelectCommand through its connection, with @NAME bound to the report parameter NAME (the
-' last one added, where the layout has one of that name too), and appends the rows, one line each,
-' to spool\<printer>.txt beside the program.
+' first of that name, as a lookup by name finds it), and appends the rows, one line each, to
+' spool\<printer>.txt beside the program.
 Imports System.IO
 Imports System.Xml.Linq
 Imports FastReport.Data
@@ -63,7 +63,15 @@ Namespace FastReport
 
     Public Class Dictionary
         Public ReadOnly Property Connections As New List(Of MsSqlDataConnection)
-        Public ReadOnly Property Parameters As New List(Of Parameter)
+        Public ReadOnly Property Parameters As New ParameterCollection()
+    End Class
+
+    Public Class ParameterCollection
+        Inherits List(Of Parameter)
+
+        Public Function FindByName(ad As String) As Parameter
+            Return Find(Function(p) p.Name = ad)
+        End Function
     End Class
 
     Public Class PrintSettings
@@ -100,7 +108,7 @@ Namespace FastReport.Data
                 con.ConnectionString = ConnectionString
                 cmd.CommandText = sql
                 cmd.CommandTimeout = CommandTimeout
-                For Each p As Parameter In parametreler.GroupBy(Function(x) x.Name).Select(Function(g) g.Last())
+                For Each p As Parameter In parametreler.GroupBy(Function(x) x.Name).Select(Function(g) g.First())
                     Dim dp As Common.DbParameter = cmd.CreateParameter()
                     dp.ParameterName = "@" & p.Name
                     dp.Value = p.Expression

@@ -75,7 +75,7 @@ Namespace SqlServerStandIn
         End Sub
 
         Protected Overrides Function BeginDbTransaction(isolationLevel As IsolationLevel) As DbTransaction
-            Return Inner.BeginTransaction(isolationLevel)
+            Return New StandInTransaction(Me, Inner.BeginTransaction(isolationLevel))
         End Function
 
         Protected Overrides Function CreateDbCommand() As DbCommand
@@ -88,10 +88,45 @@ Namespace SqlServerStandIn
         End Sub
     End Class
 
+    ''' <summary>
+    ''' A MariaDB transaction that gives back the stand-in connection it was begun on.
+    ''' </summary>
+    Public Class StandInTransaction
+        Inherits DbTransaction
+        Friend ReadOnly Inner As MySqlTransaction
+        Private ReadOnly Baglanti As StandInConnection
+
+        Friend Sub New(baglanti As StandInConnection, inner As MySqlTransaction)
+            Me.Baglanti = baglanti
+            Me.Inner = inner
+        End Sub
+
+        Protected Overrides ReadOnly Property DbConnection As DbConnection
+            Get
+                Return Baglanti
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property IsolationLevel As IsolationLevel
+            Get
+                Return Inner.IsolationLevel
+            End Get
+        End Property
+
+        Public Overrides Sub Commit()
+            Inner.Commit()
+        End Sub
+
+        Public Overrides Sub Rollback()
+            Inner.Rollback()
+        End Sub
+    End Class
+
     Public Class StandInCommand
         Inherits DbCommand
         Private ReadOnly Inner As New MySqlCommand()
         Private Baglanti As StandInConnection
+        Private Islem As StandInTransaction
 
         ''' <summary>
         ''' T-SQL as the program writes it; it is held in MariaDB's form.
@@ -152,10 +187,11 @@ Namespace SqlServerStandIn
 
         Protected Overrides Property DbTransaction As DbTransaction
             Get
-                Return Inner.Transaction
+                Return Islem
             End Get
             Set(value As DbTransaction)
-                Inner.Transaction = CType(value, MySqlTransaction)
+                Islem = CType(value, StandInTransaction)
+                Inner.Transaction = Islem?.Inner
             End Set
         End Property
 

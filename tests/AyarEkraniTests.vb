@@ -74,14 +74,15 @@ Public Class AyarEkraniTests
     End Sub
 
     <Fact>
-    Sub Kaydet_SaveHatasinda_MesajiGosterirListeyeYazar_HicSatirKalmaz()
-        Hazirla(Dizaynlar, "ALTER TABLE MOBIL_YAZDIR ADD CONSTRAINT DEPO_YOK CHECK (LOKASYON <> 3)")
+    Sub Kaydet_SaveHatasinda_MesajiGosterirListeyeYazar_EskiSatirlarKalir()
+        Hazirla(Dizaynlar, "INSERT INTO MOBIL_YAZDIR (LOKASYON, RAPOR_BELGE, YAZICI) VALUES (1, 1, 'A')",
+                "ALTER TABLE MOBIL_YAZDIR ADD CONSTRAINT DEPO_YOK CHECK (LOKASYON <> 3)")
         Dim form = Ac()
         Tikla(form, "DURDUR")
         Dim mesaj As String = Tikla(form, "KAYDET").Single()
         Assert.Contains("DEPO_YOK", mesaj)
         Assert.Equal({mesaj}, form.LISTDURUM.Items.Cast(Of String))
-        Assert.Empty(Satirlar("SELECT * FROM MOBIL_YAZDIR"))
+        Assert.Equal({"1:1:A"}, Satirlar("SELECT LOKASYON, RAPOR_BELGE, YAZICI FROM MOBIL_YAZDIR"))
     End Sub
 
     <Fact>
