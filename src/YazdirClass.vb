@@ -1,7 +1,6 @@
 Imports FastReport
 Imports FastReport.Data
 Imports FastReport.Utils
-Imports FastReport.Export.Pdf
 
 ''' <summary>
 ''' Singleton holding the three unattended print jobs for labels, orders and receipts. Each job
@@ -35,7 +34,7 @@ Public Class YazdirClass
 
             ' Any nonzero LOKASYONBAZLI limits the run to the location in LOKASYON, which is
             ' converted with CLng only in that case.
-            Dim LOKASYONBZLI As Integer = Ini.Getir("AYARLAR", "LOKASYONBAZLI", "0")
+            Dim LOKASYONBAZLI As Integer = Ini.Getir("AYARLAR", "LOKASYONBAZLI", "0")
             Dim LOKASYONID As String = Ini.Getir("AYARLAR", "LOKASYON", "0")
 
 
@@ -50,7 +49,7 @@ Public Class YazdirClass
             ' layouts gives two rows, each printed with its own layout.
             Sorgu = "SELECT DISTINCT L.ID, L.AD AS LOKASYON, ISNULL(R.YAZICI,'') AS YAZICI, E.RAPOR_BELGE FROM LOKASYON L INNER JOIN MOBIL_YAZDIR R ON L.ID=R.LOKASYON INNER JOIN ETIKET E ON E.PC_ID=L.ID WHERE LEN(R.YAZICI)>0 AND R.RAPOR_BELGE>0"
 
-            If LOKASYONBZLI <> 0 Then
+            If LOKASYONBAZLI <> 0 Then
                 Sorgu &= " AND L.ID=" & CLng(LOKASYONID)
             End If
             Dim lokasyonlar As DataTable = Datalayer.GetInstance.GetDataTable(Sorgu)
@@ -75,82 +74,81 @@ Public Class YazdirClass
                 Dim dt As DataTable = Datalayer.GetInstance.GetDataTable(Sorgu2)
                 If dt.Rows.Count > 0 Then
                     ' DOSYA holds the layout text itself, since it is passed to LoadFromString.
-                    Dim DosyaAdi As String = Datalayer.GetInstance.Degerver("SELECT DOSYA FROM RAPOR_BELGE WHERE ID=" & lokasyonlar.Rows(j)("RAPOR_BELGE"))
+                    Dim Dizayn As String = Datalayer.GetInstance.Degerver("SELECT DOSYA FROM RAPOR_BELGE WHERE ID=" & lokasyonlar.Rows(j)("RAPOR_BELGE"))
 
                     ' Comma list of the fetched IND values, such as "4,7,9". It both filters the
                     ' report data and limits the delete, so labels added after this query are
                     ' neither printed nor deleted.
-                    Dim IndListesi As String = New String(String.Join(",", dt.AsEnumerable().Select(Function(row) row("IND"))).ToArray())
-                    Using SessionVar As New Report
-                        SessionVar.LoadFromString(DosyaAdi)
+                    Dim IndListesi As String = String.Join(",", dt.AsEnumerable().Select(Function(row) row("IND")))
+                    Using Etiketrapor As New Report
+                        Etiketrapor.LoadFromString(Dizayn)
 
                         Dim ERP12ConStr As FastReport.Data.MsSqlDataConnection
                         ' A stored layout must define at least one connection, because
                         ' Connections(0) is repointed to the current database. Otherwise the
                         ' Connections(0) call throws. With no layout, a fresh connection is added
                         ' with a 30 second timeout and no login prompt.
-                        If DosyaAdi <> "" Then
-                            SessionVar.LoadFromString(DosyaAdi)
-                            SessionVar.Dictionary.Connections(0).ConnectionString = Datalayer.GetInstance.GetConnectionString
+                        If Dizayn <> "" Then
+                            Etiketrapor.LoadFromString(Dizayn)
+                            Etiketrapor.Dictionary.Connections(0).ConnectionString = Datalayer.GetInstance.GetConnectionString
                         Else
                             ERP12ConStr = New FastReport.Data.MsSqlDataConnection
                             ERP12ConStr.Name = "ERP12ConStr"
                             ERP12ConStr.LoginPrompt = False
                             ERP12ConStr.CommandTimeout = 30
                             ERP12ConStr.ConnectionString = Datalayer.GetInstance.GetConnectionString
-                            SessionVar.Dictionary.Connections.Add(ERP12ConStr)
+                            Etiketrapor.Dictionary.Connections.Add(ERP12ConStr)
                         End If
 
                         ' When the layout has no QETIKET source, its query runs as designed,
                         ' without the IND filter.
-                        Dim RAPORBELGEMS As TableDataSource = CType(SessionVar.GetDataSource("QETIKET"), TableDataSource)
+                        Dim EtiketKaynagi As TableDataSource = CType(Etiketrapor.GetDataSource("QETIKET"), TableDataSource)
 
-                        If Not IsNothing(RAPORBELGEMS) Then
+                        If Not IsNothing(EtiketKaynagi) Then
                             ' Wraps the layout query so that only the fetched labels print,
                             ' ordered by IND. The first "SELECT " gains TOP 100 PERCENT because
                             ' SQL Server allows ORDER BY in a derived table only with TOP. The
                             ' match is case-sensitive, and the inner query must expose IND.
-                            Dim komut As String = "SELECT EE.* FROM (" & Replace(RAPORBELGEMS.SelectCommand, "SELECT ", "SELECT TOP 100 PERCENT ", 1, 1) & ") AS EE WHERE EE.IND IN (" & IndListesi & ") ORDER BY EE.IND"
-                            RAPORBELGEMS.SelectCommand = komut
+                            EtiketKaynagi.SelectCommand = "SELECT EE.* FROM (" & Replace(EtiketKaynagi.SelectCommand, "SELECT ", "SELECT TOP 100 PERCENT ", 1, 1) & ") AS EE WHERE EE.IND IN (" & IndListesi & ") ORDER BY EE.IND"
                         End If
                         ' The layout's own parameters are dropped. PCID and FISID both receive the
                         ' location ID, and DIZAYNID receives the layout ID.
-                        SessionVar.Dictionary.Parameters.Clear()
+                        Etiketrapor.Dictionary.Parameters.Clear()
                         Dim PcIdParam As FastReport.Data.Parameter = New FastReport.Data.Parameter With {
                                                         .Name = "PCID",
                                                         .Expression = lokasyonlar.Rows(j)("ID")
                                                     }
 
-                        SessionVar.Dictionary.Parameters.Add(PcIdParam)
-                        Dim DID As FastReport.Data.Parameter = New FastReport.Data.Parameter With {
+                        Etiketrapor.Dictionary.Parameters.Add(PcIdParam)
+                        Dim DizaynIdParam As FastReport.Data.Parameter = New FastReport.Data.Parameter With {
                                                         .Name = "DIZAYNID",
                                                         .Expression = lokasyonlar.Rows(j)("RAPOR_BELGE")
                                                     }
-                        SessionVar.Dictionary.Parameters.Add(DID)
+                        Etiketrapor.Dictionary.Parameters.Add(DizaynIdParam)
 
                         Dim FISID As FastReport.Data.Parameter = New FastReport.Data.Parameter With {
                                                         .Name = "FISID",
                                                         .Expression = lokasyonlar.Rows(j)("ID")
                                                     }
-                        SessionVar.Dictionary.Parameters.Add(FISID)
+                        Etiketrapor.Dictionary.Parameters.Add(FISID)
 
                         ' Printer name comes from MOBIL_YAZDIR, and the print runs without a
                         ' dialog.
-                        SessionVar.PrintSettings.Printer = lokasyonlar.Rows(j)("YAZICI")
+                        Etiketrapor.PrintSettings.Printer = lokasyonlar.Rows(j)("YAZICI")
 
 
                         ' The location name is logged before printing, so a failed print still
                         ' shows which location was attempted.
                         LISTDURUM.Items.Add(lokasyonlar.Rows(j)("LOKASYON"))
 
-                        SessionVar.PrintSettings.ShowDialog = False
-                        SessionVar.Print()
+                        Etiketrapor.PrintSettings.ShowDialog = False
+                        Etiketrapor.Print()
                     End Using
                     ' Mirrors the label query's layout filter and adds the IND list. If Print
                     ' throws, this is skipped and the labels stay for the next call.
-                    Dim bsdr As String = "DELETE FROM ETIKET WHERE (RAPOR_BELGE=" & lokasyonlar.Rows(j)("RAPOR_BELGE") & " OR ISNULL(RAPOR_BELGE,0)=0) AND IND IN (" & IndListesi & ")"
+                    Dim SilSorgu As String = "DELETE FROM ETIKET WHERE (RAPOR_BELGE=" & lokasyonlar.Rows(j)("RAPOR_BELGE") & " OR ISNULL(RAPOR_BELGE,0)=0) AND IND IN (" & IndListesi & ")"
 
-                    Datalayer.GetInstance().SaveRow(bsdr)
+                    Datalayer.GetInstance().SaveRow(SilSorgu)
                 End If
 
             Next
@@ -168,11 +166,11 @@ Public Class YazdirClass
         Try
             Dim Ini As New IniFiles(Application.StartupPath & "\MobilEtiketBas.ini")
 
-            Dim LOKASYONBZLI As Integer = Ini.Getir("AYARLAR", "LOKASYONBAZLI", "0")
+            Dim LOKASYONBAZLI As Integer = Ini.Getir("AYARLAR", "LOKASYONBAZLI", "0")
             Dim LOKASYONID As String = Ini.Getir("AYARLAR", "LOKASYON", "0")
             Dim dt As DataTable
             Dim Sorgu As String
-            If LOKASYONBZLI = 0 Then
+            If LOKASYONBAZLI = 0 Then
                 ' The WHERE on R's columns removes locations without a MOBIL_YAZDIR row, so only
                 ' configured locations appear. The two branches differ only in the L.ID filter.
                 Sorgu = "SELECT L.ID,L.AD AS LOKASYON ,ISNULL(R.RAPOR_BELGE,'0') AS RAPOR_BELGE,ISNULL(R.YAZICI,'') AS YAZICI FROM LOKASYON L LEFT  JOIN MOBIL_YAZDIR R ON L.ID=R.LOKASYON WHERE LEN(R.YAZICI)>0 AND R.RAPOR_BELGE>0"
@@ -192,14 +190,14 @@ Public Class YazdirClass
 
                         ' The layout is fetched again for every order, though it is the same for
                         ' all orders of a location.
-                        Dim DosyaAdi As String = Datalayer.GetInstance.Degerver("SELECT DOSYA FROM RAPOR_BELGE  WHERE ID=" & dt.Rows(j)("RAPOR_BELGE"))
+                        Dim Dizayn As String = Datalayer.GetInstance.Degerver("SELECT DOSYA FROM RAPOR_BELGE  WHERE ID=" & dt.Rows(j)("RAPOR_BELGE"))
 
                         Using Siparisrapor As New Report
-                            Siparisrapor.LoadFromString(DosyaAdi)
+                            Siparisrapor.LoadFromString(Dizayn)
 
                             Dim ERP12ConStr As FastReport.Data.MsSqlDataConnection
-                            If DosyaAdi <> "" Then
-                                Siparisrapor.LoadFromString(DosyaAdi)
+                            If Dizayn <> "" Then
+                                Siparisrapor.LoadFromString(Dizayn)
                                 Siparisrapor.Dictionary.Connections(0).ConnectionString = Datalayer.GetInstance.GetConnectionString
                             Else
                                 ERP12ConStr = New FastReport.Data.MsSqlDataConnection
@@ -260,11 +258,11 @@ Public Class YazdirClass
     Public Sub YazdirFis(ByRef LISTDURUM As ListBox)
         Try
             Dim Ini As New IniFiles(Application.StartupPath & "\MobilEtiketBas.ini")
-            Dim LOKASYONBZLI As Integer = Ini.Getir("AYARLAR", "LOKASYONBAZLI", "0")
+            Dim LOKASYONBAZLI As Integer = Ini.Getir("AYARLAR", "LOKASYONBAZLI", "0")
             Dim LOKASYONID As String = Ini.Getir("AYARLAR", "LOKASYON", "0")
             Dim lokasyonlar As DataTable
             Dim Sorgu As String
-            If LOKASYONBZLI = 0 Then
+            If LOKASYONBAZLI = 0 Then
                 Sorgu = "SELECT L.ID,L.AD AS LOKASYON ,ISNULL(R.RAPOR_BELGE,'0') AS RAPOR_BELGE,ISNULL(R.YAZICI,'') AS YAZICI FROM LOKASYON L LEFT  JOIN MOBIL_YAZDIR R ON L.ID=R.LOKASYON WHERE LEN(R.YAZICI)>0 AND R.RAPOR_BELGE>0"
                 lokasyonlar = Datalayer.GetInstance.GetDataTable(Sorgu)
             Else
@@ -274,57 +272,56 @@ Public Class YazdirClass
 
             For j As Integer = 0 To lokasyonlar.Rows.Count - 1
 
-                ' SIPARISLER here holds receipt IDs from FIS.
                 Sorgu = "SELECT ID FROM FIS WHERE MOBIL_MI=1 AND YAZILDI=0 AND FIS_TURU=20 AND CONVERT(DATE, ISLEM_TARIHI)=CONVERT(DATE,GETDATE()) AND LOKASYON=" & lokasyonlar.Rows(j)("ID")
-                Dim SIPARISLER As DataTable = Datalayer.GetInstance.GetDataTable(Sorgu)
+                Dim FISLER As DataTable = Datalayer.GetInstance.GetDataTable(Sorgu)
 
-                If SIPARISLER.Rows.Count > 0 Then
-                    For i As Integer = 0 To SIPARISLER.Rows.Count - 1
-                        Dim DosyaAdi As String = Datalayer.GetInstance.Degerver("SELECT DOSYA FROM RAPOR_BELGE WHERE ID=" & lokasyonlar.Rows(j)("RAPOR_BELGE"))
-                        Using Siparisrapor As New Report
-                            Siparisrapor.LoadFromString(DosyaAdi)
+                If FISLER.Rows.Count > 0 Then
+                    For i As Integer = 0 To FISLER.Rows.Count - 1
+                        Dim Dizayn As String = Datalayer.GetInstance.Degerver("SELECT DOSYA FROM RAPOR_BELGE WHERE ID=" & lokasyonlar.Rows(j)("RAPOR_BELGE"))
+                        Using Fisrapor As New Report
+                            Fisrapor.LoadFromString(Dizayn)
 
                             Dim ERP12ConStr As FastReport.Data.MsSqlDataConnection
-                            If DosyaAdi <> "" Then
-                                Siparisrapor.LoadFromString(DosyaAdi)
-                                Siparisrapor.Dictionary.Connections(0).ConnectionString = Datalayer.GetInstance.GetConnectionString
+                            If Dizayn <> "" Then
+                                Fisrapor.LoadFromString(Dizayn)
+                                Fisrapor.Dictionary.Connections(0).ConnectionString = Datalayer.GetInstance.GetConnectionString
                             Else
                                 ERP12ConStr = New FastReport.Data.MsSqlDataConnection
                                 ERP12ConStr.Name = "ERP12ConStr"
                                 ERP12ConStr.LoginPrompt = False
                                 ERP12ConStr.CommandTimeout = 30
                                 ERP12ConStr.ConnectionString = Datalayer.GetInstance.GetConnectionString
-                                Siparisrapor.Dictionary.Connections.Add(ERP12ConStr)
+                                Fisrapor.Dictionary.Connections.Add(ERP12ConStr)
                             End If
 
                             ' PCID and FISID both carry the receipt ID, in place of the layout's own.
                             For Each ad As String In {"PCID", "FISID"}
-                                If Siparisrapor.Dictionary.Parameters.FindByName(ad) IsNot Nothing Then Siparisrapor.Dictionary.Parameters.Remove(Siparisrapor.Dictionary.Parameters.FindByName(ad))
+                                If Fisrapor.Dictionary.Parameters.FindByName(ad) IsNot Nothing Then Fisrapor.Dictionary.Parameters.Remove(Fisrapor.Dictionary.Parameters.FindByName(ad))
                             Next
                             Dim PcIdParam As FastReport.Data.Parameter = New FastReport.Data.Parameter With {
                                                         .Name = "PCID",
-                                                        .Expression = SIPARISLER.Rows(i)("ID")
+                                                        .Expression = FISLER.Rows(i)("ID")
                                                     }
-                            Siparisrapor.Dictionary.Parameters.Add(PcIdParam)
+                            Fisrapor.Dictionary.Parameters.Add(PcIdParam)
 
 
                             Dim FISID As FastReport.Data.Parameter = New FastReport.Data.Parameter With {
                                                         .Name = "FISID",
-                                                        .Expression = SIPARISLER.Rows(i)("ID")
+                                                        .Expression = FISLER.Rows(i)("ID")
                                                     }
-                            Siparisrapor.Dictionary.Parameters.Add(FISID)
+                            Fisrapor.Dictionary.Parameters.Add(FISID)
 
 
-                            Siparisrapor.PrintSettings.Printer = lokasyonlar.Rows(j)("YAZICI")
+                            Fisrapor.PrintSettings.Printer = lokasyonlar.Rows(j)("YAZICI")
 
                             LISTDURUM.Items.Add(lokasyonlar.Rows(j)("LOKASYON"))
 
-                            Siparisrapor.PrintSettings.ShowDialog = False
-                            Siparisrapor.Print()
+                            Fisrapor.PrintSettings.ShowDialog = False
+                            Fisrapor.Print()
                         End Using
                         ' Marked only after a successful print, so a failed receipt is retried on
                         ' the next call.
-                        Datalayer.GetInstance.SaveRow("UPDATE FIS SET YAZILDI=1 WHERE ID=" & SIPARISLER.Rows(i)("ID"))
+                        Datalayer.GetInstance.SaveRow("UPDATE FIS SET YAZILDI=1 WHERE ID=" & FISLER.Rows(i)("ID"))
 
                     Next
                 End If
