@@ -34,7 +34,7 @@ Partial Class MobilEtiketMain
         Me.DURDUR = New DevExpress.XtraEditors.SimpleButton()
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
         Me.TableLayoutPanel2 = New System.Windows.Forms.TableLayoutPanel()
-        Me.SimpleButton1 = New DevExpress.XtraEditors.SimpleButton()
+        Me.KUCULT = New DevExpress.XtraEditors.SimpleButton()
         Me.TableLayoutPanel3 = New System.Windows.Forms.TableLayoutPanel()
         Me.TableLayoutPanel4 = New System.Windows.Forms.TableLayoutPanel()
         Me.YAZICILOKASYONGRID = New DevExpress.XtraGrid.GridControl()
@@ -154,7 +154,7 @@ Partial Class MobilEtiketMain
         Me.TableLayoutPanel2.Controls.Add(Me.DURDUR, 0, 0)
         Me.TableLayoutPanel2.Controls.Add(Me.KAYDET, 1, 0)
         Me.TableLayoutPanel2.Controls.Add(Me.BASLAT, 2, 0)
-        Me.TableLayoutPanel2.Controls.Add(Me.SimpleButton1, 3, 0)
+        Me.TableLayoutPanel2.Controls.Add(Me.KUCULT, 3, 0)
         Me.TableLayoutPanel2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanel2.Location = New System.Drawing.Point(0, 469)
         Me.TableLayoutPanel2.Margin = New System.Windows.Forms.Padding(0)
@@ -165,15 +165,15 @@ Partial Class MobilEtiketMain
         Me.TableLayoutPanel2.Size = New System.Drawing.Size(705, 38)
         Me.TableLayoutPanel2.TabIndex = 2
         '
-        'SimpleButton1
+        'KUCULT
         '
-        Me.SimpleButton1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SimpleButton1.Location = New System.Drawing.Point(528, 0)
-        Me.SimpleButton1.Margin = New System.Windows.Forms.Padding(0)
-        Me.SimpleButton1.Name = "SimpleButton1"
-        Me.SimpleButton1.Size = New System.Drawing.Size(177, 38)
-        Me.SimpleButton1.TabIndex = 6
-        Me.SimpleButton1.Text = "Küçült"
+        Me.KUCULT.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.KUCULT.Location = New System.Drawing.Point(528, 0)
+        Me.KUCULT.Margin = New System.Windows.Forms.Padding(0)
+        Me.KUCULT.Name = "KUCULT"
+        Me.KUCULT.Size = New System.Drawing.Size(177, 38)
+        Me.KUCULT.TabIndex = 6
+        Me.KUCULT.Text = "Küçült"
         '
         'TableLayoutPanel3
         '
@@ -383,7 +383,7 @@ Partial Class MobilEtiketMain
     Private WithEvents BASLAT As DevExpress.XtraEditors.SimpleButton
     Private WithEvents KAYDET As DevExpress.XtraEditors.SimpleButton
     Private WithEvents DURDUR As DevExpress.XtraEditors.SimpleButton
-    Private WithEvents SimpleButton1 As DevExpress.XtraEditors.SimpleButton
+    Private WithEvents KUCULT As DevExpress.XtraEditors.SimpleButton
     Private WithEvents YAZICILOKASYONGRID As DevExpress.XtraGrid.GridControl
     Private WithEvents YAZICILOKASYONGRD As DevExpress.XtraGrid.Views.Grid.GridView
     Private WithEvents ID As DevExpress.XtraGrid.Columns.GridColumn

@@ -1,13 +1,12 @@
 Imports System.Configuration
 Imports System.Globalization
 Imports System.Threading
-Imports MobilEtiketBas.Module1
 Imports Microsoft.Win32
 Public Class MobilEtiketMain
 
     ''' <summary>
     ''' True while the print timer is running: set on load and by BASLAT, cleared by DURDUR.
-    ''' SimpleButton1 only sends the form to the tray while it is True.
+    ''' KUCULT only sends the form to the tray while it is True.
     ''' </summary>
     Dim durum As Boolean = True
     ''' <summary>
@@ -21,15 +20,15 @@ Public Class MobilEtiketMain
     ''' </summary>
     Dim secilenLokasyon As Long
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub MobilEtiketMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' SIPARISYAZDIR takes precedence over FIS_YAZDIR. DizaynlariGetir and Timer1_Tick test
         ' them in the same order, so the designs offered in the grid always match the kind of
         ' document being printed.
-        SIPARIS_YAZDIR = ConfigurationManager.AppSettings.Item("SIPARISYAZDIR").ToString.Trim
-        FIS_YAZDIR = ConfigurationManager.AppSettings.Item("FIS_YAZDIR").ToString.Trim
+        SIPARIS_YAZDIR = ConfigurationManager.AppSettings.Item("SIPARISYAZDIR").Trim
+        FIS_YAZDIR = ConfigurationManager.AppSettings.Item("FIS_YAZDIR").Trim
 
-        GenelAyalar()
+        GenelAyarlar()
         IniAyarlariniGetir()
         LokasyonlariGetir()
 
@@ -52,7 +51,7 @@ Public Class MobilEtiketMain
 
     Private Uygulama As Mutex
 
-    Private Sub GenelAyalar()
+    Private Sub GenelAyarlar()
 
         ' Held as long as the program runs, so a second copy finds it taken and ends.
         Uygulama = New Mutex(False, "SINGLE_INSTANCE_APP_MUTEX")
@@ -70,12 +69,11 @@ Public Class MobilEtiketMain
         newCulture.NumberFormat.CurrencyGroupSeparator = ","
         Thread.CurrentThread.CurrentCulture = newCulture
         Module1.DecimalSeparator = CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
-        Dim File As RegistryKey
         ' Writes ProductName = ExecutablePath under the current user's Run key on every launch, so
         ' Windows starts the program at logon and follows the exe if it moves.
-        File = Registry.CurrentUser.CreateSubKey("SOFTWARE\MICROSOFT\WINDOWS\CURRENTVERSION\RUN")
-        File.SetValue(Application.ProductName.ToString, Application.ExecutablePath.ToString)
-        File.Close()
+        Dim RunAnahtari As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\MICROSOFT\WINDOWS\CURRENTVERSION\RUN")
+        RunAnahtari.SetValue(Application.ProductName, Application.ExecutablePath)
+        RunAnahtari.Close()
 
         ' Starts hidden in the tray. MENU is enabled only while hidden; GOSTER disables it again
         ' when the window is shown.
@@ -169,9 +167,7 @@ Public Class MobilEtiketMain
 
     Private Sub KAYDET_Click(sender As Object, e As EventArgs) Handles KAYDET.Click
 
-        Dim Ini As IniFiles
-
-        Ini = New IniFiles(Application.StartupPath & "\MobilEtiketBas.ini")
+        Dim Ini As New IniFiles(Application.StartupPath & "\MobilEtiketBas.ini")
         Ini.YazSayi("AYARLAR", "LOKASYONBAZLI", 1)
 
         Dim TableParameter As New ArrayList
@@ -231,8 +227,7 @@ Public Class MobilEtiketMain
 
         End If
 
-        Dim LastError As String
-        LastError = ""
+        Dim LastError As String = ""
 
         If TableParameter.Count > 0 Then
             ' A result of "E" from Save is treated as failure: the message comes from
@@ -309,7 +304,7 @@ Public Class MobilEtiketMain
     Private Sub DURDUR_Click(sender As Object, e As EventArgs) Handles DURDUR.Click
 
         ' Stopping the timer unlocks the settings controls for editing. durum = False then makes
-        ' SimpleButton1 refuse to hide the window until BASLAT is pressed.
+        ' KUCULT refuse to hide the window until BASLAT is pressed.
         Timer1.Enabled = False
         Timer1.Interval = 30000
         Timer1.Stop()
@@ -325,7 +320,7 @@ Public Class MobilEtiketMain
 
     End Sub
 
-    Private Sub SimpleButton1_Click(sender As Object, e As EventArgs) Handles SimpleButton1.Click
+    Private Sub KUCULT_Click(sender As Object, e As EventArgs) Handles KUCULT.Click
         If durum = True Then
             Me.ShowInTaskbar = False
             Me.WindowState = FormWindowState.Minimized

@@ -1,5 +1,3 @@
-Imports MobilEtiketBas.YazdirClass
-
 Module Module1
 
     ''' <summary>

@@ -124,7 +124,7 @@ Public Class AyarEkraniTests
         Tikla(form, "DURDUR")
         Assert.All(ayarlar, Sub(k) Assert.True(k.Enabled))
         Assert.False(form.Timer1.Enabled)
-        Tikla(form, "SimpleButton1")
+        Tikla(form, "KUCULT")
         Assert.Equal({"Önce start etmelisiniz"}, form.LISTDURUM.Items.Cast(Of String))
         Assert.Equal(FormWindowState.Normal, form.WindowState)
 
@@ -132,7 +132,7 @@ Public Class AyarEkraniTests
         Assert.All(ayarlar, Sub(k) Assert.False(k.Enabled))
         Assert.Empty(form.LISTDURUM.Items)
         Assert.True(form.Timer1.Enabled)
-        Tikla(form, "SimpleButton1")
+        Tikla(form, "KUCULT")
         Assert.Equal(FormWindowState.Minimized, form.WindowState)
         Assert.False(form.ShowInTaskbar)
         Assert.True(form.MENU.Enabled)
