@@ -61,14 +61,14 @@ Public Class MobilEtiketMain
         End If
 
         ' Starts from tr-TR but sets "." as the decimal separator and "," as the group separator
-        ' for numbers and currency. Module1.DecimalSeparator therefore receives ".".
+        ' for numbers and currency. Yardimci.DecimalSeparator therefore receives ".".
         Dim newCulture As CultureInfo = CultureInfo.CreateSpecificCulture("tr-TR")
         newCulture.NumberFormat.NumberDecimalSeparator = "."
         newCulture.NumberFormat.NumberGroupSeparator = ","
         newCulture.NumberFormat.CurrencyDecimalSeparator = "."
         newCulture.NumberFormat.CurrencyGroupSeparator = ","
         Thread.CurrentThread.CurrentCulture = newCulture
-        Module1.DecimalSeparator = CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
+        Yardimci.DecimalSeparator = CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
         ' Writes ProductName = ExecutablePath under the current user's Run key on every launch, so
         ' Windows starts the program at logon and follows the exe if it moves.
         Dim RunAnahtari As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\MICROSOFT\WINDOWS\CURRENTVERSION\RUN")

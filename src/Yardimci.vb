@@ -1,4 +1,4 @@
-Module Module1
+Module Yardimci
 
     ''' <summary>
     ''' Shared data access object, taken from Datalayer.GetInstance when the module is first used.
